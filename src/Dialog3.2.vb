@@ -13,8 +13,8 @@ Partial Public Class Dialog3
     Friend WithEvents ToolTip1 As System.Windows.Forms.ToolTip
     Friend WithEvents Label5 As System.Windows.Forms.Label
 
-    Dim PenPRESET() As Pen
-    Dim itemNum As Integer
+    Dim PenPRESET(12) As Pen
+    Dim itemNum As Integer = 1
 
     ' **************************************************
     Private Sub Dialog3_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load

@@ -604,8 +604,8 @@ Partial Public Class Dialog3
                 For pcn = 0 To 10
                     dp.DrawLine(PenPRESET(11), 520, ((pcn + 1) * 30) - 15, 525, ((pcn + 1) * 30) - 15)
                     ' The right axis runs from b down to 0 in steps of b/10. With b = 20 it reads
-                    ' 20, 18, ... 0.
-                    r = Format(b - (pcn * (b / 10)), "0")
+                    ' 20.0, 18.0, ... 0.0.
+                    r = Format(b - (pcn * (b / 10)), "0.0")
                     dp.DrawString(r, font, Brushes.Gray, 530, ((pcn + 1) * 30) - 21)
                 Next pcn
 
@@ -912,7 +912,7 @@ texr1:
                         p(pcn1) = New PointF(40 + (8 * pcn1), 315 - (300 * (nrm2(pcn, pcn1) / (areasm + 0.1))))
                         rh = rh + 0.1F
                     Loop Until rh > 3
-                    dp.DrawCurve(PenPRESET(pcn + 1), p)
+                    dp.DrawCurve(PenPRESET(pcn), p)
                 Next pcn
             End If
 

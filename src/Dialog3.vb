@@ -852,7 +852,7 @@ Partial Public Class Dialog3
                         Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                         Points(j) = p1
                     Next
-                    e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
+                    e.Graphics.DrawCurve(PenPRESET(k), Points)
                 Next
             End If
 
