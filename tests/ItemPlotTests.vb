@@ -98,12 +98,14 @@ Public Class ItemPlotTests
     ' Pixels that the screen and the saved image show in clearly different colours, left of and
     ' above the picture box's 12-pixel margin, which the screen copy leaves blank, aside.
     Private Function Differences(ByVal screen As Bitmap, ByVal saved As Bitmap) As Integer
+        Dim count As Integer
         For x As Integer = 12 To 616
             For y As Integer = 12 To 349
                 Dim p As Color = screen.GetPixel(x, y), q As Color = saved.GetPixel(x, y)
-                If Math.Abs(CInt(p.R) - q.R) + Math.Abs(CInt(p.G) - q.G) + Math.Abs(CInt(p.B) - q.B) > 150 Then Differences += 1
+                If Math.Abs(CInt(p.R) - q.R) + Math.Abs(CInt(p.G) - q.G) + Math.Abs(CInt(p.B) - q.B) > 150 Then count += 1
             Next
         Next
+        Return count
     End Function
 
 End Class
