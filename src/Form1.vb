@@ -47,6 +47,7 @@ Public Class Form1
             Dim md As String = f(1).ToUpper
             Select Case md
                 Case "1PLM", "2PLM", "3PLM"
+                    ' One to three parameters, as the name counts them.
                     count = CInt(md.Substring(0, 1))
                     If k <> 2 Then Return bad & md & " items have 2 categories."
                 Case "GRM", "GPCM", "RSM", "NON"
