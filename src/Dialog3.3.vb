@@ -708,9 +708,9 @@ Partial Public Class Dialog3
                     pkk0(0, pcn1) = sum_pk1(0) / cc
                     For pcn3 = 1 To form1.cate(itemNum) - 1
                         pkk0(pcn3, pcn1) = sum_pk1(pcn3) / cc
-                        ' Information here is the variance of the category score: sum of k^2*P(k)
-                        ' minus (sum of k*P(k))^2. For two categories with P(1) = 0.5 it is 0.5 -
-                        ' 0.25 = 0.25.
+                        ' Information here is D^2 times the variance of the category score: sum of
+                        ' k^2*P(k) minus (sum of k*P(k))^2. For two categories with P(1) = 0.5 it is
+                        ' D^2*(0.5 - 0.25) = 0.25*D^2.
                         sum_X(pcn1) = sum_X(pcn1) + (pcn3 ^ 2 * pkk0(pcn3, pcn1))
                         sum_X1(pcn1) = sum_X1(pcn1) + (pcn3 * pkk0(pcn3, pcn1))
                     Next pcn3
@@ -718,7 +718,7 @@ Partial Public Class Dialog3
                     sum_X1(pcn1) = sum_X1(pcn1) ^ 2
                     ' Row cate holds the total item information. Rows 0 to cate-1 are filled later
                     ' with the category shares, so pkk needs cate(itemNum) of at most 11.
-                    pkk(form1.cate(itemNum), pcn1) = sum_X(pcn1) - sum_X1(pcn1)
+                    pkk(form1.cate(itemNum), pcn1) = form1.D ^ 2 * (sum_X(pcn1) - sum_X1(pcn1))
 
                     If pkk(form1.cate(itemNum), pcn1) > areasm Then areasm = pkk(form1.cate(itemNum), pcn1)
                     rh = rh + 0.1F
@@ -830,7 +830,7 @@ texg1:
 
                     sum_X1r(pcn1) = sum_X1r(pcn1) ^ 2
 
-                    pkrk(form1.cate(itemNum), pcn1) = (sum_Xr(pcn1) - sum_X1r(pcn1))
+                    pkrk(form1.cate(itemNum), pcn1) = (form1.D ^ 2 * (sum_Xr(pcn1) - sum_X1r(pcn1)))
                     If pkrk(form1.cate(itemNum), pcn1) > areasm Then areasm = pkrk(form1.cate(itemNum), pcn1)
                     rh = rh + 0.1F
                 Loop Until rh > 3
@@ -1061,7 +1061,7 @@ texr1:
                             Next pcn3
                             sum_X1(pcn) = sum_X1(pcn) ^ 2
 
-                            arayTcc(pcn) = arayTcc(pcn) + (sum_X(pcn) - sum_X1(pcn))
+                            arayTcc(pcn) = arayTcc(pcn) + form1.D ^ 2 * (sum_X(pcn) - sum_X1(pcn))
 
                         End If
 
@@ -1164,7 +1164,7 @@ texr1:
                             Next pcn3
                             sum_X1r(pcn) = sum_X1r(pcn) ^ 2
 
-                            arayTcc(pcn) = arayTcc(pcn) + ((sum_Xr(pcn) - sum_X1r(pcn)))
+                            arayTcc(pcn) = arayTcc(pcn) + (form1.D ^ 2 * (sum_Xr(pcn) - sum_X1r(pcn)))
 
                         End If
 

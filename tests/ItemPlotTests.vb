@@ -95,6 +95,40 @@ Public Class ItemPlotTests
         End Using
     End Sub
 
+    <Fact>
+    Sub PcmAndRsmInformationFollowTheNormalMetric()
+        Restart()
+        MainForm.Show()
+        Later(Sub()
+                  Click(Options.CheckBox1)
+                  Options.OK_Button.PerformClick()
+              End Sub)
+        MainForm.Button3.PerformClick()
+        ' One item four ways: two categories, b = 0, slope 1. With D = 1.7 each peaks at D² / 4.
+        Dim items As String = IO.Path.GetTempFileName()
+        IO.File.WriteAllText(items, "P1 1PLM 2 0.0" & vbLf & "P2 PCM 2 0.0" & vbLf & "P3 RSM 2 0.0 0.0" & vbLf & "P4 GPCM 2 1.0 0.0")
+        Assert.Equal("", MainForm.LoadItems(items))
+        IO.File.Delete(items)
+        Using plot As New Global.WinGen.Dialog3
+            plot.Show()
+            plot.RadioButton2.Checked = True
+            ' The left axis labels, 0.82 at the top, in the strip left of the axis line at x = 40.
+            Dim axis = Function(b As Bitmap) Enumerable.Range(0, 35 * 330).Select(Function(n) b.GetPixel(n Mod 35, n \ 35).ToArgb())
+            Dim onePl = axis(Snapshot(plot.PictureBox1)).ToArray()
+            For i As Integer = 2 To 3
+                plot.NumericUpDown1.Value = i
+                Assert.Equal(onePl, axis(Snapshot(plot.PictureBox1)))
+                Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
+                ChooseFile(file)
+                plot.Button1.PerformClick()
+                Using saved As New Bitmap(file)
+                    Assert.True(Differences(Snapshot(plot.PictureBox1), saved) < 50)
+                End Using
+                IO.File.Delete(file)
+            Next
+        End Using
+    End Sub
+
     ' Pixels that the screen and the saved image show in clearly different colours, left of and
     ' above the picture box's 12-pixel margin, which the screen copy leaves blank, aside.
     Private Function Differences(ByVal screen As Bitmap, ByVal saved As Bitmap) As Integer
