@@ -653,10 +653,11 @@ Partial Public Class Dialog3
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
                         SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                     Next
-                    ' This is D² times the score variance Σ k²P − (Σ k·P)². The k = 0 category adds
-                    ' nothing to either sum, so the loop above starts at 1. For cate = 2 with P(1) =
-                    ' 0.5 it gives D² × (0.5 − 0.25) = 0.25 D². Row cate of SuquarePk_t holds this
-                    ' total item curve, and rows 0 to cate − 1 get it split by category probability below.
+                    ' This is D² times the score variance Σ k²P − (Σ k·P)². The k = 0 category
+                    ' adds nothing to either sum, so the loop above starts at 1. For cate = 2 with
+                    ' P(1) = 0.5 it gives D² × (0.5 − 0.25) = 0.25 D². Row cate of SuquarePk_t
+                    ' holds this total item curve, and rows 0 to cate − 1 get it split by category
+                    ' probability below.
                     SumA_Suquare(j) = SumA_Suquare(j) ^ 2
                     SuquarePk_t(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
                     If SuquarePk_t(form1.cate(itemNum), j) > Yscale Then Yscale = SuquarePk_t(form1.cate(itemNum), j)
