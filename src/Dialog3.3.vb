@@ -25,7 +25,7 @@ Partial Public Class Dialog3
 
         ' NON has no information curve, so with the information option the click returns before
         ' drawing or saving anything.
-        If RadioButton2.Checked = True And form1.model(itemNum) = "NON" Then Exit Sub
+        If RadioButton2.Checked = True And form1.model(NumericUpDown1.Value) = "NON" Then Exit Sub
         Dim pcn, a1, th As Integer
         Dim x1, y1, yy As Single
 

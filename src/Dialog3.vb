@@ -13,7 +13,7 @@ Partial Public Class Dialog3
         Next
         ' Information curves are not drawn for nonparametric items. The handler leaves before the
         ' canvas is cleared. The match is on the exact text "NON".
-        If RadioButton2.Checked And form1.model(itemNum) = "NON" Then Exit Sub
+        If RadioButton2.Checked And form1.model(NumericUpDown1.Value) = "NON" Then Exit Sub
 
         ' There are 61 points, one per 0.1 from −3 to 3. Each curve overwrites this shared array
         ' before drawing.

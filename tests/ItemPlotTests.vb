@@ -42,6 +42,18 @@ Public Class ItemPlotTests
             Assert.Equal(Color.Blue, Nearest(Darkest(Snapshot(plot.PictureBox1), 280, 98, 104), Color.Blue, Color.Black))
             plot.NumericUpDown1.Value = 9
             Assert.Equal("WinGen does not compute Item Infomations for Non-parametric models", plot.Label3.Text)
+            ' Item 1 typed over the NON item and not yet entered: the plot and Save take item 1.
+            Dim typed As TextBox = plot.NumericUpDown1.Controls.OfType(Of TextBox)().First()
+            typed.Text = "1"
+            Assert.Equal(Color.Blue, Nearest(Darkest(Snapshot(plot.PictureBox1), 280, 98, 104), Color.Blue, Color.Black))
+            Assert.Equal("ITEM: I1     1PLM     Par.B: 0.000", plot.Label2.Text)
+            plot.NumericUpDown1.Value = 9
+            typed.Text = "1"
+            Dim offered As String = "", file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
+            ChooseFile(file, Sub(name) offered = name)
+            plot.Button1.PerformClick()
+            Assert.Equal("IIF1", offered)
+            IO.File.Delete(file)
         End Using
     End Sub
 
