@@ -12,13 +12,17 @@ Partial Public Class Dialog3
         dp.FillRectangle(New SolidBrush(Color.White), 1, 1, 617, 350)
         b = 0
 
-        ' b counts the score points of the whole test, cate - 1 per item. Items with 2, 2 and 4
-        ' categories give b = 5. It is the top of the TCC scale.
+        ' b counts the score points of the whole test: cate - 1 per item, 1 per NON item and none
+        ' per NRM item. Items with 2, 2 and 4 categories give b = 5. It is the top of the TCC
+        ' scale.
         For k = 1 To form1.m
-            For m = 2 To form1.cate(k)
+            If form1.model(k) = "NRM" Then Continue For
+            For m = 2 To If(form1.model(k) = "NON", 2, form1.cate(k))
                 b = b + 1
             Next m
         Next k
+        ' A test of NRM items alone has no score points; a scale of 1 keeps its TCC at 0.
+        If b = 0 Then b = 1
 
         'antialiasing
         dp.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias

@@ -3,14 +3,18 @@ Partial Public Class Dialog3
 
     Private Sub Plot(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles PictureBox1.Paint
         ' TotalCat is the highest possible test score, since each item adds cate − 1. For example,
-        ' items with 2, 2 and 4 categories give 1 + 1 + 3 = 5. The TCC is divided by it so the
-        ' curve spans 0..1 of the plot height.
+        ' items with 2, 2 and 4 categories give 1 + 1 + 3 = 5. A NON item adds 1 and an NRM item
+        ' nothing, as in the TCC below. The TCC is divided by it so the curve spans 0..1 of the
+        ' plot height.
         Dim TotalCat As Integer
         For i = 1 To form1.m
-            For j As Integer = 2 To form1.cate(i)
+            If form1.model(i) = "NRM" Then Continue For
+            For j As Integer = 2 To If(form1.model(i) = "NON", 2, form1.cate(i))
                 TotalCat = TotalCat + 1
             Next
         Next
+        ' A test of NRM items alone has no score points; a scale of 1 keeps its TCC at 0.
+        If TotalCat = 0 Then TotalCat = 1
         ' Information curves are not drawn for nonparametric items. The handler leaves before the
         ' canvas is cleared. The match is on the exact text "NON".
         If RadioButton2.Checked And form1.model(NumericUpDown1.Value) = "NON" Then Exit Sub

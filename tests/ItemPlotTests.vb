@@ -64,6 +64,10 @@ Public Class ItemPlotTests
             plot.CheckBox1.Checked = True
             Assert.Equal(Color.Gray, Nearest(Darkest(Snapshot(plot.PictureBox1), 520, 60, 300), Color.Gray, Color.Black))
             Assert.Equal("Items based on NRM do NOT contribute to computing TCC.", plot.Label4.Text)
+            ' The top score is 15: NRM adds none and NON 1. At proficiency 2 (x = 440) the TCC of
+            ' 13.2 stands at y = 51, above the GRM item's curves.
+            plot.NumericUpDown1.Value = 4
+            Assert.Equal(Color.Gray, Nearest(Darkest(Snapshot(plot.PictureBox1), 440, 45, 58), Color.Gray, Color.Orange))
             plot.RadioButton2.Checked = True
             Assert.Equal(Color.Gray, Nearest(Darkest(Snapshot(plot.PictureBox1), 520, 60, 300), Color.Gray, Color.Black))
         End Using
@@ -80,7 +84,7 @@ Public Class ItemPlotTests
             Using saved As New Bitmap(file)
                 Assert.Equal(Imaging.ImageFormat.Gif.Guid, saved.RawFormat.Guid)
                 Assert.Equal(New Size(617, 350), saved.Size)
-                ' The right-hand TCC axis reads 22.0, 19.8 … 0.0 on the screen and in the file.
+                ' The right-hand TCC axis reads 15.0, 13.5 … 0.0 on the screen and in the file.
                 Assert.True(Differences(Snapshot(plot.PictureBox1), saved) < 50)
             End Using
             IO.File.Delete(file)
