@@ -9,7 +9,7 @@ Partial Public Class Dialog3
         Dim bmp1 As New System.Drawing.Bitmap(617, 350)
         dp = System.Drawing.Graphics.FromImage(bmp1)
 
-        dp.FillRectangle(New SolidBrush(Color.White), 1, 1, 617, 350)
+        dp.FillRectangle(Brushes.White, 1, 1, 617, 350)
         b = 0
 
         ' b counts the score points of the whole test: cate - 1 per item, 1 per NON item and none
@@ -1220,5 +1220,7 @@ texr1:
                 bmp1.Save(SaveFileDialog1.FileName, System.Drawing.Imaging.ImageFormat.Gif)
             End If
         End If
+        dp.Dispose()
+        bmp1.Dispose()
     End Sub
 End Class
