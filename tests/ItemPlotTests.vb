@@ -49,9 +49,8 @@ Public Class ItemPlotTests
             Assert.Equal("ITEM: I1     1PLM     Par.B: 0.000", plot.Label2.Text)
             plot.NumericUpDown1.Value = 9
             typed.Text = "1"
-            Dim offered As String = "", file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
-            ChooseFile(file, Sub(name) offered = name)
-            plot.Button1.PerformClick()
+            Dim offered As String = ""
+            Dim file As String = SaveToTemp(plot, Sub(name) offered = name)
             Assert.Equal("IIF1", offered)
             IO.File.Delete(file)
         End Using
@@ -77,9 +76,8 @@ Public Class ItemPlotTests
     Sub SaveWritesTheScreensPlotAsGif()
         Using plot = OpenPlot()
             plot.CheckBox1.Checked = True
-            Dim offered As String = "", file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
-            ChooseFile(file, Sub(name) offered = name)
-            plot.Button1.PerformClick()
+            Dim offered As String = ""
+            Dim file As String = SaveToTemp(plot, Sub(name) offered = name)
             Assert.Equal("ICC1", offered)
             Using saved As New Bitmap(file)
                 Assert.Equal(Imaging.ImageFormat.Gif.Guid, saved.RawFormat.Guid)
@@ -100,9 +98,8 @@ Public Class ItemPlotTests
             Dim screen As Bitmap = Snapshot(plot.PictureBox1)
             Assert.Equal(Color.Orange, Nearest(Darkest(screen, 577, 192, 196), Color.Orange, Color.SkyBlue, Color.Red))
             Assert.Equal(Color.Orange, Nearest(Darkest(screen, 280, 15, 120), Color.Orange, Color.SkyBlue, Color.Red))
-            Dim offered As String = "", file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
-            ChooseFile(file, Sub(name) offered = name)
-            plot.Button1.PerformClick()
+            Dim offered As String = ""
+            Dim file As String = SaveToTemp(plot, Sub(name) offered = name)
             Assert.Equal("IIF8", offered)
             Using saved As New Bitmap(file)
                 Assert.Equal(Color.Orange, Nearest(Darkest(saved, 280, 15, 120), Color.Orange, Color.SkyBlue, Color.Red))
@@ -134,9 +131,7 @@ Public Class ItemPlotTests
             For i As Integer = 2 To 3
                 plot.NumericUpDown1.Value = i
                 Assert.Equal(onePl, axis(Snapshot(plot.PictureBox1)))
-                Dim file As String = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
-                ChooseFile(file)
-                plot.Button1.PerformClick()
+                Dim file As String = SaveToTemp(plot)
                 Using saved As New Bitmap(file)
                     Assert.True(Differences(Snapshot(plot.PictureBox1), saved) < 50)
                 End Using
@@ -144,6 +139,14 @@ Public Class ItemPlotTests
             Next
         End Using
     End Sub
+
+    ' Clicks Save and picks a new temporary GIF in the dialog, whose path it returns for the
+    ' caller to delete; offered gets the name that the dialog showed first.
+    Private Function SaveToTemp(ByVal plot As Global.WinGen.Dialog3, Optional ByVal offered As Action(Of String) = Nothing) As String
+        SaveToTemp = IO.Path.Combine(IO.Path.GetTempPath(), Guid.NewGuid().ToString() & ".gif")
+        ChooseFile(SaveToTemp, offered)
+        plot.Button1.PerformClick()
+    End Function
 
     ' Pixels that the screen and the saved image show in clearly different colours, left of and
     ' above the picture box's 12-pixel margin, which the screen copy leaves blank, aside.
