@@ -12,21 +12,21 @@ Public Class Dialog4
 
     ''' <summary>
     ''' Handles Click, not CheckedChanged, so it runs only on user clicks; setting Checked from
-    ''' code, as at 402, leaves GroupBox203 as it was.
+    ''' code, as CheckBox204 does, leaves GroupBox203 as it was.
     ''' </summary>
-    Private Sub CheckBox202_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox202.Click
+    Private Sub CheckBox202_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox202.Click
         If CheckBox202.Checked = True Then
             GroupBox203.Enabled = True
         Else
             GroupBox203.Enabled = False
-            ' A batch file needs the input files, so clearing this clears it too; 402 keeps the
-            ' reverse rule.
+            ' A batch file needs the input files, so clearing this clears it too; CheckBox204 keeps
+            ' the reverse rule.
             CheckBox204.Checked = False
         End If
     End Sub
 
 
-    Private Sub CheckBox2021_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2021.Click
+    Private Sub CheckBox2021_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2021.Click
         If CheckBox2021.Checked = True Then
             Button205.Enabled = True
             TextBox1.Enabled = True
@@ -42,7 +42,7 @@ Public Class Dialog4
         End If
     End Sub
 
-    Private Sub CheckBox203_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox203.Click
+    Private Sub CheckBox203_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox203.Click
 
         If CheckBox203.Checked = True Then
             GroupBox204.Enabled = True
@@ -69,7 +69,7 @@ Public Class Dialog4
 
     End Sub
 
-    Private Sub CheckBox2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.Click
+    Private Sub CheckBox2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CheckBox2.Click
         If CheckBox2.Checked Then
             GroupBox1.Enabled = True
         Else
