@@ -240,7 +240,7 @@ Partial Public Class Dialog3
             ' Plot for RSM
             If form1.model(itemNum) = "RSM" Then
                 Dim vBsum(10) As Single
-                Dim RejL2(10) As Single
+                Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
@@ -253,17 +253,17 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
                             vBsum(k) = 1
-                            RejL2(k) = 0
+                            LogitSum(k) = 0
                         Else
                             vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k))))
-                            ' RejL2 is the running sum of D·(t − b1 − c(k)) over steps 1..k, where
+                            ' LogitSum is the running sum of D·(t − b1 − c(k)) over steps 1..k, where
                             ' b(item, 1) is the shared location and c(item, k) the step
                             ' parameters. Its exponent over the total across all categories is
                             ' each category probability. With t = b1 and c(1) = 0 on a
                             ' two-category item, both logits are 0 and each category gets 0.5.
-                            RejL2(k) = form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k)) + RejL2(k - 1)
+                            LogitSum(k) = form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k)) + LogitSum(k - 1)
                         End If
-                        Pk(k) = Math.Exp(RejL2(k))
+                        Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
@@ -285,7 +285,7 @@ Partial Public Class Dialog3
             ' Plot for PCM
             If form1.model(itemNum) = "PCM" Then
                 Dim vBsum(10) As Single
-                Dim RejL2(10) As Single
+                Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
@@ -298,14 +298,14 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
                             vBsum(k) = 1
-                            RejL2(k) = 0
+                            LogitSum(k) = 0
                         Else
                             vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, k))))
                             ' For partial credit, the running sum uses a separate step location
                             ' b(item, k) for each step and no c term.
-                            RejL2(k) = form1.D * (t - form1.b(itemNum, k)) + RejL2(k - 1)
+                            LogitSum(k) = form1.D * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
-                        Pk(k) = Math.Exp(RejL2(k))
+                        Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
@@ -327,7 +327,7 @@ Partial Public Class Dialog3
             ' Plot for GPCM
             If form1.model(itemNum) = "GPCM" Then
                 Dim vBsum(10) As Single
-                Dim RejL2(10) As Single
+                Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
@@ -340,12 +340,12 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
                             vBsum(k) = 1
-                            RejL2(k) = 0
+                            LogitSum(k) = 0
                         Else
                             vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k))))
-                            RejL2(k) = form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k)) + RejL2(k - 1)
+                            LogitSum(k) = form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
-                        Pk(k) = Math.Exp(RejL2(k))
+                        Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
@@ -368,7 +368,7 @@ Partial Public Class Dialog3
                 Dim k As Integer
                 ii = -1
                 Dim Pk(form1.cate(itemNum), 60) As Single
-                Dim RLicA(60) As Single
+                Dim ExpSum(60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     ii = ii + 1
                     form1.b(itemNum, 0) = 0
@@ -376,10 +376,10 @@ Partial Public Class Dialog3
                         ' Nominal categories are numbered 1..cate here, not 0..cate − 1. b is the
                         ' intercept and a the slope for each category, and there is no D factor.
                         Pk(k, ii) = Math.Exp(form1.b(itemNum, k) + form1.a(itemNum, k) * t)
-                        RLicA(ii) = RLicA(ii) + Pk(k, ii)
+                        ExpSum(ii) = ExpSum(ii) + Pk(k, ii)
                     Next
                     For k = 1 To form1.cate(itemNum)
-                        Pk(k, ii) = Pk(k, ii) / RLicA(ii)
+                        Pk(k, ii) = Pk(k, ii) / ExpSum(ii)
                     Next
                 Next
                 For k = 1 To form1.cate(itemNum)
@@ -457,7 +457,7 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(j).ToUpper = "RSM" Then
                             Dim vBsum(10) As Single
-                            Dim RejL2(10) As Single
+                            Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim Sumvalue As Single
                             Sumvalue = 0
@@ -465,12 +465,12 @@ Partial Public Class Dialog3
                             For ii1 As Integer = 0 To form1.cate(j) - 1
                                 If ii1 = 0 Then
                                     vBsum(ii1) = 1
-                                    RejL2(ii1) = 0
+                                    LogitSum(ii1) = 0
                                 Else
                                     vBsum(ii1) = 1 / (1 + Math.Exp(-form1.D * (i - form1.b(j, 1) - form1.c(j, ii1))))
-                                    RejL2(ii1) = form1.D * (i - form1.b(j, 1) - form1.c(j, ii1)) + RejL2(ii1 - 1)
+                                    LogitSum(ii1) = form1.D * (i - form1.b(j, 1) - form1.c(j, ii1)) + LogitSum(ii1 - 1)
                                 End If
-                                Pk(ii1) = Math.Exp(RejL2(ii1))
+                                Pk(ii1) = Math.Exp(LogitSum(ii1))
                                 Sumvalue = Sumvalue + Pk(ii1)
                             Next
                             ' Pk(cate) is never filled in this block, so the last pass adds 0. The
@@ -482,7 +482,7 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(j) = "PCM" Then
                             Dim vBsum(10) As Single
-                            Dim RejL2(10) As Single
+                            Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim Sumvalue As Single
@@ -491,12 +491,12 @@ Partial Public Class Dialog3
                             For k = 0 To form1.cate(j) - 1
                                 If k = 0 Then
                                     vBsum(k) = 1
-                                    RejL2(k) = 0
+                                    LogitSum(k) = 0
                                 Else
                                     vBsum(k) = 1 / (1 + Math.Exp(form1.D * -(i - (form1.b(j, k)))))
-                                    RejL2(k) = form1.D * (i - (form1.b(j, k))) + RejL2(k - 1)
+                                    LogitSum(k) = form1.D * (i - (form1.b(j, k))) + LogitSum(k - 1)
                                 End If
-                                Pk(k) = Math.Exp(RejL2(k))
+                                Pk(k) = Math.Exp(LogitSum(k))
                                 Sumvalue = Sumvalue + Pk(k)
                             Next
                             ' The last pass adds 0 and the sum is the expected score, for the same
@@ -507,7 +507,7 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(j) = "GPCM" Then
                             Dim vBsum(10) As Single
-                            Dim RejL2(10) As Single
+                            Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim Sumvalue As Single
@@ -516,12 +516,12 @@ Partial Public Class Dialog3
                             For k = 0 To form1.cate(j) - 1
                                 If k = 0 Then
                                     vBsum(k) = 1
-                                    RejL2(k) = 0
+                                    LogitSum(k) = 0
                                 Else
                                     vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(j, 1) * (i - form1.b(j, k))))
-                                    RejL2(k) = form1.D * form1.a(j, 1) * (i - form1.b(j, k)) + RejL2(k - 1)
+                                    LogitSum(k) = form1.D * form1.a(j, 1) * (i - form1.b(j, k)) + LogitSum(k - 1)
                                 End If
-                                Pk(k) = Math.Exp(RejL2(k))
+                                Pk(k) = Math.Exp(LogitSum(k))
                                 Sumvalue = Sumvalue + Pk(k)
                             Next
                             For k = 1 To form1.cate(j)
@@ -628,14 +628,14 @@ Partial Public Class Dialog3
             ' Plot for PCM
             If form1.model(itemNum) = "PCM" Then
                 Dim vBsum(10) As Single
-                Dim RejL2(10) As Single
+                Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim SuquarePk_t(11, 60) As Single
+                Dim SumI(11, 60) As Single
                 Dim SumA(60) As Single
-                Dim SumA_Suquare(60) As Single
+                Dim SquaredMean(60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -643,28 +643,28 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
                             vBsum(k) = 1
-                            RejL2(k) = 0
+                            LogitSum(k) = 0
                         Else
                             vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, k))))
-                            RejL2(k) = form1.D * (t - form1.b(itemNum, k)) + RejL2(k - 1)
+                            LogitSum(k) = form1.D * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
-                        Pk(k) = Math.Exp(RejL2(k))
+                        Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     Pk_t(0, j) = Pk(0) / sum
                     For k = 1 To form1.cate(itemNum) - 1
                         Pk_t(k, j) = Pk(k) / sum
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                        SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
+                        SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
                     Next
                     ' This is D² times the score variance Σ k²P − (Σ k·P)². The k = 0 category
                     ' adds nothing to either sum, so the loop above starts at 1. For cate = 2 with
-                    ' P(1) = 0.5 it gives D² × (0.5 − 0.25) = 0.25 D². Row cate of SuquarePk_t
+                    ' P(1) = 0.5 it gives D² × (0.5 − 0.25) = 0.25 D². Row cate of SumI
                     ' holds this total item curve, and rows 0 to cate − 1 get it split by category
                     ' probability below.
-                    SumA_Suquare(j) = SumA_Suquare(j) ^ 2
-                    SuquarePk_t(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
-                    If SuquarePk_t(form1.cate(itemNum), j) > Yscale Then Yscale = SuquarePk_t(form1.cate(itemNum), j)
+                    SquaredMean(j) = SquaredMean(j) ^ 2
+                    SumI(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
+                    If SumI(form1.cate(itemNum), j) > Yscale Then Yscale = SumI(form1.cate(itemNum), j)
                 Next
                 For k = 0 To form1.cate(itemNum)
                     j = -1
@@ -675,9 +675,9 @@ Partial Public Class Dialog3
                             ' Category rows hold the total information times that category's
                             ' probability, so they add up to the total curve in row cate. The k =
                             ' cate pass leaves the total as it is and draws it with pen cate + 1.
-                            SuquarePk_t(k, j) = SuquarePk_t(form1.cate(itemNum), j) * Pk_t(k, j)
+                            SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SuquarePk_t(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                         Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
@@ -688,14 +688,14 @@ Partial Public Class Dialog3
             ' Plot for GPCM
             If form1.model(itemNum) = "GPCM" Then
                 Dim vBsum(10) As Single
-                Dim RejL2(10) As Single
+                Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim SuquarePk_t(11, 60) As Single
+                Dim SumI(11, 60) As Single
                 Dim SumA(60) As Single
-                Dim SumA_Suquare(60) As Single
+                Dim SquaredMean(60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -703,25 +703,25 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
                             vBsum(k) = 1
-                            RejL2(k) = 0
+                            LogitSum(k) = 0
                         Else
                             vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k))))
-                            RejL2(k) = form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k)) + RejL2(k - 1)
+                            LogitSum(k) = form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
-                        Pk(k) = Math.Exp(RejL2(k))
+                        Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     Pk_t(0, j) = Pk(0) / sum
                     For k = 1 To form1.cate(itemNum) - 1
                         Pk_t(k, j) = Pk(k) / sum
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                        SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
+                        SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
                     Next
-                    SumA_Suquare(j) = SumA_Suquare(j) ^ 2
+                    SquaredMean(j) = SquaredMean(j) ^ 2
                     ' This is the same score variance as in PCM, scaled by D²·a² for the item
                     ' slope.
-                    SuquarePk_t(form1.cate(itemNum), j) = ((form1.D) ^ 2 * (form1.a(itemNum, 1)) ^ 2) * (SumA(j) - SumA_Suquare(j))
-                    If SuquarePk_t(form1.cate(itemNum), j) > Yscale Then Yscale = SuquarePk_t(form1.cate(itemNum), j)
+                    SumI(form1.cate(itemNum), j) = ((form1.D) ^ 2 * (form1.a(itemNum, 1)) ^ 2) * (SumA(j) - SquaredMean(j))
+                    If SumI(form1.cate(itemNum), j) > Yscale Then Yscale = SumI(form1.cate(itemNum), j)
                 Next
                 For k = 0 To form1.cate(itemNum)
                     j = -1
@@ -729,9 +729,9 @@ Partial Public Class Dialog3
                         j = j + 1
                         If k = form1.cate(itemNum) Then
                         Else
-                            SuquarePk_t(k, j) = SuquarePk_t(form1.cate(itemNum), j) * Pk_t(k, j)
+                            SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SuquarePk_t(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                         Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
@@ -741,12 +741,12 @@ Partial Public Class Dialog3
             ' Plot for RSM
             If form1.model(itemNum) = "RSM" Then
                 Dim vBsum(10) As Single
-                Dim RejL2(10) As Single
+                Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
-                Dim SuquarePk_t(11, 60) As Single
+                Dim SumI(11, 60) As Single
                 Dim SumA(60) As Single
-                Dim SumA_Suquare(60) As Single
+                Dim SquaredMean(60) As Single
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
                 Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
@@ -757,22 +757,22 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
                             vBsum(k) = 1
-                            RejL2(k) = 0
+                            LogitSum(k) = 0
                         Else
                             vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k))))
-                            RejL2(k) = form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k)) + RejL2(k - 1)
+                            LogitSum(k) = form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k)) + LogitSum(k - 1)
                         End If
-                        Pk(k) = Math.Exp(RejL2(k))
+                        Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
                         Pk_t(k, j) = Pk(k) / sum
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                        SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
+                        SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
                     Next
-                    SumA_Suquare(j) = SumA_Suquare(j) ^ 2
-                    SuquarePk_t(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
-                    If SuquarePk_t(form1.cate(itemNum), j) > Yscale Then Yscale = SuquarePk_t(form1.cate(itemNum), j)
+                    SquaredMean(j) = SquaredMean(j) ^ 2
+                    SumI(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
+                    If SumI(form1.cate(itemNum), j) > Yscale Then Yscale = SumI(form1.cate(itemNum), j)
                 Next
                 For k = 0 To form1.cate(itemNum)
                     j = -1
@@ -780,9 +780,9 @@ Partial Public Class Dialog3
                         j = j + 1
                         If k = form1.cate(itemNum) Then
                         Else
-                            SuquarePk_t(k, j) = SuquarePk_t(form1.cate(itemNum), j) * Pk_t(k, j)
+                            SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SuquarePk_t(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                         Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
@@ -795,7 +795,7 @@ Partial Public Class Dialog3
                 Yscale = 0
                 j = -1
                 Dim Pk(form1.cate(itemNum), 60) As Single
-                Dim RLicA(60) As Single
+                Dim ExpSum(60) As Single
                 Dim m(form1.cate(itemNum)) As Single
                 Dim SumI(11, 60) As Single
                 Dim k As Integer
@@ -809,11 +809,11 @@ Partial Public Class Dialog3
                     SumA = 0
                     For k = 1 To form1.cate(itemNum)
                         Pk(k, j) = Math.Exp(form1.b(itemNum, k) + (form1.a(itemNum, k) * t))
-                        RLicA(j) = RLicA(j) + Pk(k, j)
+                        ExpSum(j) = ExpSum(j) + Pk(k, j)
                     Next
 
                     For k = 1 To form1.cate(itemNum)
-                        Pk(k, j) = Pk(k, j) / RLicA(j)
+                        Pk(k, j) = Pk(k, j) / ExpSum(j)
                     Next
                     For k = 1 To form1.cate(itemNum)
                         ' m(k) ends as the slope of category k. It is a(k)·P(k)·(1 − P(k)) minus
@@ -973,65 +973,65 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(i) = "PCM" Then
                             Dim vBsum(10) As Single
-                            Dim RejL2(10) As Single
+                            Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
-                            Dim SuquarePk_t(11, 60) As Single
+                            Dim SumI(11, 60) As Single
                             Dim SumA(60) As Single
-                            Dim SumA_Suquare(60) As Single
+                            Dim SquaredMean(60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
                                 If k = 0 Then
                                     vBsum(k) = 1
-                                    RejL2(k) = 0
+                                    LogitSum(k) = 0
                                 Else
                                     vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(i, k))))
-                                    RejL2(k) = form1.D * (t - form1.b(i, k)) + RejL2(k - 1)
+                                    LogitSum(k) = form1.D * (t - form1.b(i, k)) + LogitSum(k - 1)
                                 End If
-                                Pk(k) = Math.Exp(RejL2(k))
+                                Pk(k) = Math.Exp(LogitSum(k))
                                 sum = sum + Pk(k)
                             Next
                             Pk_t(0, j) = Pk(0) / sum
                             For k = 1 To form1.cate(i) - 1
                                 Pk_t(k, j) = Pk(k) / sum
                                 SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                                SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
+                                SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
                             Next
-                            SumA_Suquare(j) = SumA_Suquare(j) ^ 2
-                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
+                            SquaredMean(j) = SquaredMean(j) ^ 2
+                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
                         End If
                         If form1.model(i) = "GPCM" Then
                             Dim vBsum(10) As Single
-                            Dim RejL2(10) As Single
+                            Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
-                            Dim SuquarePk_t(11, 60) As Single
+                            Dim SumI(11, 60) As Single
                             Dim SumA(60) As Single
-                            Dim SumA_Suquare(60) As Single
+                            Dim SquaredMean(60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
                                 If k = 0 Then
                                     vBsum(k) = 1
-                                    RejL2(k) = 0
+                                    LogitSum(k) = 0
                                 Else
                                     vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(i, 1) * (t - form1.b(i, k))))
-                                    RejL2(k) = form1.D * form1.a(i, 1) * (t - form1.b(i, k)) + RejL2(k - 1)
+                                    LogitSum(k) = form1.D * form1.a(i, 1) * (t - form1.b(i, k)) + LogitSum(k - 1)
                                 End If
-                                Pk(k) = Math.Exp(RejL2(k))
+                                Pk(k) = Math.Exp(LogitSum(k))
                                 sum = sum + Pk(k)
                             Next
                             Pk_t(0, j) = Pk(0) / sum
                             For k = 1 To form1.cate(i) - 1
                                 Pk_t(k, j) = Pk(k) / sum
                                 SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                                SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
+                                SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
                             Next
-                            SumA_Suquare(j) = SumA_Suquare(j) ^ 2
-                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (form1.a(i, 1)) ^ 2 * (SumA(j) - SumA_Suquare(j))
+                            SquaredMean(j) = SquaredMean(j) ^ 2
+                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (form1.a(i, 1)) ^ 2 * (SumA(j) - SquaredMean(j))
                         End If
                         If form1.model(i) = "GRM" Then
                             Dim m(10) As Single
@@ -1067,12 +1067,12 @@ Partial Public Class Dialog3
 
                         If form1.model(i) = "RSM" Then
                             Dim vBsum(10) As Single
-                            Dim RejL2(10) As Single
+                            Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
-                            Dim SuquarePk_t(11, 60) As Single
+                            Dim SumI(11, 60) As Single
                             Dim SumA(60) As Single
-                            Dim SumA_Suquare(60) As Single
+                            Dim SquaredMean(60) As Single
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
                             Dim Pk_t_1(form1.cate(i) - 1, 60) As Single
                             Dim sum As Single = 0
@@ -1080,21 +1080,21 @@ Partial Public Class Dialog3
                             For k = 0 To form1.cate(i) - 1
                                 If k = 0 Then
                                     vBsum(k) = 1
-                                    RejL2(k) = 0
+                                    LogitSum(k) = 0
                                 Else
                                     vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(i, 1) - form1.c(i, k))))
-                                    RejL2(k) = form1.D * (t - form1.b(i, 1) - form1.c(i, k)) + RejL2(k - 1)
+                                    LogitSum(k) = form1.D * (t - form1.b(i, 1) - form1.c(i, k)) + LogitSum(k - 1)
                                 End If
-                                Pk(k) = Math.Exp(RejL2(k))
+                                Pk(k) = Math.Exp(LogitSum(k))
                                 sum = sum + Pk(k)
                             Next
                             For k = 0 To form1.cate(i) - 1
                                 Pk_t(k, j) = Pk(k) / sum
                                 SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                                SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
+                                SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
                             Next
-                            SumA_Suquare(j) = SumA_Suquare(j) ^ 2
-                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
+                            SquaredMean(j) = SquaredMean(j) ^ 2
+                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
                         End If
                         If form1.model(i) = "NRM" Then
                         End If
