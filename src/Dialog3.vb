@@ -119,8 +119,7 @@ Partial Public Class Dialog3
                     Dim tmp3 As Single = (Math.Exp(form1.D * (i - form1.b(itemNum, 1))) / (1 + Math.Exp(form1.D * (i - form1.b(itemNum, 1)))))
                     ' x = 40 + 8·j maps −3..3 onto 40..520 at 80 px per unit, and y = 315 − 300·p
                     ' maps probability 0..1 onto 315..15.
-                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * tmp3)
-                    Points(j) = p1
+                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * tmp3)
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -132,8 +131,7 @@ Partial Public Class Dialog3
                 For i As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim tmp3 As Single = Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))) / (1 + Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))))
-                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * tmp3)
-                    Points(j) = p1
+                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * tmp3)
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -145,8 +143,7 @@ Partial Public Class Dialog3
                 For i As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim tmp3 As Single = (form1.c(itemNum, 1) + (1 - form1.c(itemNum, 1)) * (Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))) / (1 + Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))))))
-                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * tmp3)
-                    Points(j) = p1
+                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * tmp3)
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -182,55 +179,45 @@ Partial Public Class Dialog3
                             vn1 = vn1 + (vn2 - vn1) / (tmp / tmp2)
                         End If
                     Next
-                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * vn1)
-                    Points(j) = p1
+                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * vn1)
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
             End If
 
             ' Plot for GRM
             If form1.model(itemNum) = "GRM" Then
-                ' These work arrays have 11 slots, so an item can have at most 11 categories in
+                ' This work array has 11 slots, so an item can have at most 11 categories in
                 ' these loops.
-                Dim vBsum(10) As Single
-                Dim Pk(10) As Single
-                Dim Ip(10) As Single
+                Dim Boundary(10) As Single
                 Dim k As Integer
-                Dim D_a_t As Single
-                Dim uk_t As Single
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
-                    Dim sum As Single = 0
                     ' This writes 0 into column 0 of the shared b table for this item on every
                     ' repaint. The k = 0 branch below never reads it, but any other code reading
                     ' b(item, 0) sees 0 afterwards.
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
-                        D_a_t = form1.a(itemNum, 1)
-                        uk_t = form1.b(itemNum, k)
                         If k = 0 Then
-                            vBsum(k) = 1
+                            Boundary(k) = 1
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * D_a_t * (t - uk_t)))
+                            Boundary(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k))))
                             ' P(k − 1) = P*(k − 1) − P*(k) needs the previous boundary, so k must
                             ' run upward. For cate = 3, boundaries 1, 0.8 and 0.3 give category
                             ' probabilities 0.2, 0.5 and 0.3.
-                            Pk_t_1(k - 1, j) = vBsum(k - 1) - vBsum(k)
+                            Pk_t(k - 1, j) = Boundary(k - 1) - Boundary(k)
                         End If
                         ' The top category keeps its whole boundary probability, because there is
                         ' no boundary above it.
-                        If k = form1.cate(itemNum) - 1 Then Pk_t_1(k, j) = vBsum(k)
+                        If k = form1.cate(itemNum) - 1 Then Pk_t(k, j) = Boundary(k)
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -239,23 +226,19 @@ Partial Public Class Dialog3
 
             ' Plot for RSM
             If form1.model(itemNum) = "RSM" Then
-                Dim vBsum(10) As Single
                 Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
-                            vBsum(k) = 1
                             LogitSum(k) = 0
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k))))
                             ' LogitSum is the running sum of D·(t − b1 − c(k)) over steps 1..k, where
                             ' b(item, 1) is the shared location and c(item, k) the step
                             ' parameters. Its exponent over the total across all categories is
@@ -267,15 +250,14 @@ Partial Public Class Dialog3
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
-                        Pk_t_1(k, j) = Pk(k) / sum
+                        Pk_t(k, j) = Pk(k) / sum
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -284,23 +266,19 @@ Partial Public Class Dialog3
 
             ' Plot for PCM
             If form1.model(itemNum) = "PCM" Then
-                Dim vBsum(10) As Single
                 Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
-                            vBsum(k) = 1
                             LogitSum(k) = 0
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, k))))
                             ' For partial credit, the running sum uses a separate step location
                             ' b(item, k) for each step and no c term.
                             LogitSum(k) = form1.D * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
@@ -309,15 +287,14 @@ Partial Public Class Dialog3
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
-                        Pk_t_1(k, j) = Pk(k) / sum
+                        Pk_t(k, j) = Pk(k) / sum
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -326,38 +303,33 @@ Partial Public Class Dialog3
 
             ' Plot for GPCM
             If form1.model(itemNum) = "GPCM" Then
-                Dim vBsum(10) As Single
                 Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
-                            vBsum(k) = 1
                             LogitSum(k) = 0
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k))))
                             LogitSum(k) = form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
                         Pk(k) = Math.Exp(LogitSum(k))
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
-                        Pk_t_1(k, j) = Pk(k) / sum
+                        Pk_t(k, j) = Pk(k) / sum
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -386,8 +358,7 @@ Partial Public Class Dialog3
                     ii = -1
                     For t As Single = -3 To 3 Step 0.1
                         ii = ii + 1
-                        Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * Pk(k, ii))
-                        Points(ii) = p1
+                        Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * Pk(k, ii))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k), Points)
                 Next
@@ -436,7 +407,6 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(j) = "GRM" Then
                             Dim Pk(10) As Single
-                            Dim Pk_t(form1.cate(j) - 1, 60) As Single
                             For ii1 As Integer = 1 To CInt(form1.cate(j)) - 1
                                 If ii1 = 1 Then Pk(0) = 1
                                 ' Math.Pow(Math.Exp(1), x) is e^x, so this is the same logistic
@@ -456,7 +426,6 @@ Partial Public Class Dialog3
                             Next
                         End If
                         If form1.model(j).ToUpper = "RSM" Then
-                            Dim vBsum(10) As Single
                             Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim Sumvalue As Single
@@ -464,10 +433,8 @@ Partial Public Class Dialog3
                             form1.b(j, 0) = 0
                             For ii1 As Integer = 0 To form1.cate(j) - 1
                                 If ii1 = 0 Then
-                                    vBsum(ii1) = 1
                                     LogitSum(ii1) = 0
                                 Else
-                                    vBsum(ii1) = 1 / (1 + Math.Exp(-form1.D * (i - form1.b(j, 1) - form1.c(j, ii1))))
                                     LogitSum(ii1) = form1.D * (i - form1.b(j, 1) - form1.c(j, ii1)) + LogitSum(ii1 - 1)
                                 End If
                                 Pk(ii1) = Math.Exp(LogitSum(ii1))
@@ -481,7 +448,6 @@ Partial Public Class Dialog3
                             Next
                         End If
                         If form1.model(j) = "PCM" Then
-                            Dim vBsum(10) As Single
                             Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
@@ -490,10 +456,8 @@ Partial Public Class Dialog3
                             form1.b(j, 0) = 0
                             For k = 0 To form1.cate(j) - 1
                                 If k = 0 Then
-                                    vBsum(k) = 1
                                     LogitSum(k) = 0
                                 Else
-                                    vBsum(k) = 1 / (1 + Math.Exp(form1.D * -(i - (form1.b(j, k)))))
                                     LogitSum(k) = form1.D * (i - (form1.b(j, k))) + LogitSum(k - 1)
                                 End If
                                 Pk(k) = Math.Exp(LogitSum(k))
@@ -506,7 +470,6 @@ Partial Public Class Dialog3
                             Next
                         End If
                         If form1.model(j) = "GPCM" Then
-                            Dim vBsum(10) As Single
                             Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
@@ -515,10 +478,8 @@ Partial Public Class Dialog3
                             form1.b(j, 0) = 0
                             For k = 0 To form1.cate(j) - 1
                                 If k = 0 Then
-                                    vBsum(k) = 1
                                     LogitSum(k) = 0
                                 Else
-                                    vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(j, 1) * (i - form1.b(j, k))))
                                     LogitSum(k) = form1.D * form1.a(j, 1) * (i - form1.b(j, k)) + LogitSum(k - 1)
                                 End If
                                 Pk(k) = Math.Exp(LogitSum(k))
@@ -538,8 +499,7 @@ Partial Public Class Dialog3
 
                 For ii = 0 To 60
                     ' Est / TotalCat scales the expected test score into 0..1 of the plot height.
-                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / TotalCat))
-                    Points(ii) = p1
+                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / TotalCat))
                 Next
                 ' If the curve cannot be drawn, the handler stops here and the right-hand axis and
                 ' its labels are skipped.
@@ -579,8 +539,7 @@ Partial Public Class Dialog3
                     ' Dividing by Yscale + 0.1 keeps the peak just below the top and avoids
                     ' dividing by zero when every value is 0. For Yscale = 0.9 the peak lands at y
                     ' = 315 − 300 × 0.9 = 45.
-                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
-                    Points(ii) = p1
+                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -597,8 +556,7 @@ Partial Public Class Dialog3
                     If Yscale < Est(j) Then Yscale = Est(j)
                 Next
                 For ii = 0 To 60
-                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
-                    Points(ii) = p1
+                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -606,8 +564,6 @@ Partial Public Class Dialog3
 
             ' Plot for 3PLM
             If form1.model(itemNum).ToUpper = "3PLM" Then
-                Dim u As Single
-                u = form1.D
                 Dim Est(60) As Single
                 j = -1
                 For i As Single = -3 To 3 Step 0.1
@@ -618,8 +574,7 @@ Partial Public Class Dialog3
                     If Yscale < Est(j) Then Yscale = Est(j)
                 Next
                 For ii = 0 To 60
-                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
-                    Points(ii) = p1
+                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -627,7 +582,6 @@ Partial Public Class Dialog3
 
             ' Plot for PCM
             If form1.model(itemNum) = "PCM" Then
-                Dim vBsum(10) As Single
                 Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
@@ -642,10 +596,8 @@ Partial Public Class Dialog3
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
-                            vBsum(k) = 1
                             LogitSum(k) = 0
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, k))))
                             LogitSum(k) = form1.D * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
                         Pk(k) = Math.Exp(LogitSum(k))
@@ -677,8 +629,7 @@ Partial Public Class Dialog3
                             ' cate pass leaves the total as it is and draws it with pen cate + 1.
                             SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
                 Next
@@ -687,7 +638,6 @@ Partial Public Class Dialog3
 
             ' Plot for GPCM
             If form1.model(itemNum) = "GPCM" Then
-                Dim vBsum(10) As Single
                 Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
@@ -702,10 +652,8 @@ Partial Public Class Dialog3
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
-                            vBsum(k) = 1
                             LogitSum(k) = 0
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k))))
                             LogitSum(k) = form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k)) + LogitSum(k - 1)
                         End If
                         Pk(k) = Math.Exp(LogitSum(k))
@@ -731,8 +679,7 @@ Partial Public Class Dialog3
                         Else
                             SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
                 Next
@@ -740,7 +687,6 @@ Partial Public Class Dialog3
 
             ' Plot for RSM
             If form1.model(itemNum) = "RSM" Then
-                Dim vBsum(10) As Single
                 Dim LogitSum(10) As Single
                 Dim Pk(10) As Single
                 Dim k As Integer
@@ -749,17 +695,14 @@ Partial Public Class Dialog3
                 Dim SquaredMean(60) As Single
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
-                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
                     form1.b(itemNum, 0) = 0
                     For k = 0 To form1.cate(itemNum) - 1
                         If k = 0 Then
-                            vBsum(k) = 1
                             LogitSum(k) = 0
                         Else
-                            vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k))))
                             LogitSum(k) = form1.D * (t - form1.b(itemNum, 1) - form1.c(itemNum, k)) + LogitSum(k - 1)
                         End If
                         Pk(k) = Math.Exp(LogitSum(k))
@@ -782,8 +725,7 @@ Partial Public Class Dialog3
                         Else
                             SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
                 Next
@@ -854,8 +796,7 @@ Partial Public Class Dialog3
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
-                        Points(j) = p1
+                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k), Points)
                 Next
@@ -870,7 +811,6 @@ Partial Public Class Dialog3
                 Dim k As Integer
                 Dim SumA As Single
                 j = -1
-                Dim dummy_Pk(form1.cate(itemNum) - 1, 60) As Single
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     ' Clearing the first 12 slots at each step covers items with up to 11
@@ -884,14 +824,10 @@ Partial Public Class Dialog3
                     ' term of the information sum.
                     m(form1.cate(itemNum)) = 0
                     For k = 0 To form1.cate(itemNum) - 1
-                        Dim D_a_t, uk_t As Single
-
-                        D_a_t = form1.a(itemNum, 1)
-                        uk_t = form1.b(itemNum, k)
                         If k = 0 Then
                             m(k) = 1
                         Else
-                            m(k) = 1 / (1 + Math.Exp(-form1.D * D_a_t * (t - uk_t)))
+                            m(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (t - form1.b(itemNum, k))))
                             Pk_t(k - 1, j) = m(k - 1) - m(k)
                         End If
                         If k = form1.cate(itemNum) - 1 Then Pk_t(k, j) = m(k)
@@ -925,11 +861,9 @@ Partial Public Class Dialog3
                         ' NaN from a 0/0 category term goes the same way, because comparisons with
                         ' NaN are false.
                         If 315 - 300 * (SumI(k, j) / (Yscale + 0.1)) < 315 Then
-                            Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
-                            Points(j) = p1
+                            Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
                         Else
-                            Dim p1 As New PointF(40 + 8 * j, 315)
-                            Points(j) = p1
+                            Points(j) = New PointF(40 + 8 * j, 315)
                         End If
 
                     Next
@@ -972,22 +906,18 @@ Partial Public Class Dialog3
                             SumC(j) = SumC(j) + form1.D ^ 2 * tmp * (1 - tmp) * form1.a(i, 1) ^ 2 * (tmp2 / tmp) ^ 2
                         End If
                         If form1.model(i) = "PCM" Then
-                            Dim vBsum(10) As Single
                             Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
-                            Dim SumI(11, 60) As Single
                             Dim SumA(60) As Single
                             Dim SquaredMean(60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
                                 If k = 0 Then
-                                    vBsum(k) = 1
                                     LogitSum(k) = 0
                                 Else
-                                    vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(i, k))))
                                     LogitSum(k) = form1.D * (t - form1.b(i, k)) + LogitSum(k - 1)
                                 End If
                                 Pk(k) = Math.Exp(LogitSum(k))
@@ -1003,22 +933,18 @@ Partial Public Class Dialog3
                             SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
                         End If
                         If form1.model(i) = "GPCM" Then
-                            Dim vBsum(10) As Single
                             Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
-                            Dim SumI(11, 60) As Single
                             Dim SumA(60) As Single
                             Dim SquaredMean(60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
                                 If k = 0 Then
-                                    vBsum(k) = 1
                                     LogitSum(k) = 0
                                 Else
-                                    vBsum(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(i, 1) * (t - form1.b(i, k))))
                                     LogitSum(k) = form1.D * form1.a(i, 1) * (t - form1.b(i, k)) + LogitSum(k - 1)
                                 End If
                                 Pk(k) = Math.Exp(LogitSum(k))
@@ -1036,25 +962,17 @@ Partial Public Class Dialog3
                         If form1.model(i) = "GRM" Then
                             Dim m(10) As Single
                             Dim Ak(10) As Single
-                            Dim SumI(11, 60) As Single
-                            Dim Pk_t(form1.cate(i) - 1) As Single
-                            Dim dummy_Pk(form1.cate(i) - 1) As Single
                             Dim SumAk As Single
                             Dim k As Integer
                             form1.b(i, 0) = 0
                             m(form1.cate(i)) = 0
                             SumAk = 0
-                            Dim SumA, SumB As Single
                             For k = 0 To form1.cate(i) - 1
-                                SumA = form1.a(i, 1)
-                                SumB = form1.b(i, k)
                                 If k = 0 Then
                                     m(k) = 1
                                 Else
-                                    m(k) = 1 / (1 + Math.Exp(-form1.D * SumA * (t - SumB)))
-                                    Pk_t(k - 1) = m(k - 1) - m(k)
+                                    m(k) = 1 / (1 + Math.Exp(-form1.D * form1.a(i, 1) * (t - form1.b(i, k))))
                                 End If
-                                If k = form1.cate(i) - 1 Then Pk_t(k) = m(k)
                             Next
                             For k = 0 To form1.cate(i) - 1
                                 Ak(k) = (form1.D * form1.a(i, 1) * m(k) * (1 - m(k)) - form1.D * form1.a(i, 1) * m(k + 1) * (1 - m(k + 1))) ^ 2 / (m(k) - m(k + 1))
@@ -1066,23 +984,18 @@ Partial Public Class Dialog3
                         End If
 
                         If form1.model(i) = "RSM" Then
-                            Dim vBsum(10) As Single
                             Dim LogitSum(10) As Single
                             Dim Pk(10) As Single
                             Dim k As Integer
-                            Dim SumI(11, 60) As Single
                             Dim SumA(60) As Single
                             Dim SquaredMean(60) As Single
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
-                            Dim Pk_t_1(form1.cate(i) - 1, 60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
                                 If k = 0 Then
-                                    vBsum(k) = 1
                                     LogitSum(k) = 0
                                 Else
-                                    vBsum(k) = 1 / (1 + Math.Exp(-form1.D * (t - form1.b(i, 1) - form1.c(i, k))))
                                     LogitSum(k) = form1.D * (t - form1.b(i, 1) - form1.c(i, k)) + LogitSum(k - 1)
                                 End If
                                 Pk(k) = Math.Exp(LogitSum(k))
@@ -1103,8 +1016,7 @@ Partial Public Class Dialog3
                 Next
 
                 For ii = 0 To 60
-                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (SumC(ii) / (Yscale2 + 0.1)))
-                    Points(ii) = p1
+                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (SumC(ii) / (Yscale2 + 0.1)))
                 Next
                 Try
                     e.Graphics.DrawCurve(PenPRESET(11), Points)
