@@ -239,8 +239,8 @@ Partial Public Class Dialog3
                         If k = 0 Then
                             LogitSum(k) = 0
                         Else
-                            ' LogitSum is the running sum of D·(t − b1 − c(k)) over steps 1..k, where
-                            ' b(item, 1) is the shared location and c(item, k) the step
+                            ' LogitSum is the running sum of D·(t − b1 − c(k)) over steps 1..k,
+                            ' where b(item, 1) is the shared location and c(item, k) the step
                             ' parameters. Its exponent over the total across all categories is
                             ' each category probability. With t = b1 and c(1) = 0 on a
                             ' two-category item, both logits are 0 and each category gets 0.5.
