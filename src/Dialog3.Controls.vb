@@ -1,4 +1,3 @@
-Imports System.Drawing.Drawing2D
 Partial Public Class Dialog3
     Inherits System.Windows.Forms.Form
 

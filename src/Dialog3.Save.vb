@@ -60,7 +60,7 @@ Partial Public Class Dialog3
         For pcn = 1 To 12
             ' This is true only for even pcn. Those long ticks fall on whole theta values, e.g.
             ' pcn = 6 at x = 280 for theta 0.
-            If CSng(pcn / 2) = CInt(pcn / 2) Then
+            If pcn / 2 = CInt(pcn / 2) Then
                 dp.DrawLine(Pens.Black, pcn * 40 + 40, 315, pcn * 40 + 40, 325)
             Else
                 dp.DrawLine(Pens.Black, pcn * 40 + 40, 315, pcn * 40 + 40, 320)
@@ -192,7 +192,7 @@ Partial Public Class Dialog3
                 dp.DrawCurve(Pens.Blue, p)
             End If
 
-            If form1.model(itemNum).ToString.ToUpper = "NON" Then
+            If form1.model(itemNum).ToUpper = "NON" Then
 
                 ' NON values are placed at cate equally spaced theta nodes. With cate = 7, mm = 1
                 ' and the nodes fall at -3, -2, ... 3.
@@ -442,7 +442,7 @@ Partial Public Class Dialog3
                         If form1.model(k).ToUpper = "3PLM" Then
                             y(pcn) = y(pcn) + (form1.c(k, 1) + (1 - form1.c(k, 1)) * (Math.Exp(form1.D * form1.a(k, 1) * (X - form1.b(k, 1))) / (1 + Math.Exp(form1.D * form1.a(k, 1) * (X - form1.b(k, 1))))))
                         End If
-                        If form1.model(k).ToString.ToUpper = "NON" Then
+                        If form1.model(k).ToUpper = "NON" Then
                             mm = (6 / (form1.cate(k) - 1))
                             pcn1 = 0 : d_X = 0
                             'pcn=number of yaxis
@@ -478,7 +478,7 @@ Partial Public Class Dialog3
                             'Poly. ITEM CHARAC. (GRM)
 
                             '---P******(true function)
-                            For m2 = 1 To CInt(form1.cate(k)) - 1
+                            For m2 = 1 To form1.cate(k) - 1
                                 If m2 = 1 Then pk(0) = 1
                                 ' Math.Exp(1) ^ z is e^z, so this is the logistic boundary curve
                                 ' for category m2.
@@ -909,7 +909,7 @@ texr1:
                     rh = rh + 0.1F
                 Loop Until rh > 3
 
-                For pcn = 1 To CInt(form1.cate(itemNum)) + 1
+                For pcn = 1 To form1.cate(itemNum) + 1
                     pcn1 = -1 : rh = -3
                     Do
                         pcn1 = pcn1 + 1

@@ -150,7 +150,7 @@ Partial Public Class Dialog3
             End If
 
             ' Plot for NON
-            If form1.model(itemNum).ToString.ToUpper = "NON" Then
+            If form1.model(itemNum).ToUpper = "NON" Then
                 Dim tmp As Single
                 ' A nonparametric item holds cate values at evenly spaced nodes across −3..3, with
                 ' node spacing 6 / (cate − 1). So cate = 7 gives nodes at −3, −2, …, 3, and cate
@@ -378,7 +378,7 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(j).ToUpper = "2PLM" Then Est(ii) = Est(ii) + Math.Exp(form1.D * form1.a(j, 1) * (i - form1.b(j, 1))) / (1 + Math.Exp(form1.D * form1.a(j, 1) * (i - form1.b(j, 1))))
                         If form1.model(j).ToUpper = "3PLM" Then Est(ii) = Est(ii) + (form1.c(j, 1) + (1 - form1.c(j, 1)) * (Math.Exp(form1.D * form1.a(j, 1) * (i - form1.b(j, 1))) / (1 + Math.Exp(form1.D * form1.a(j, 1) * (i - form1.b(j, 1))))))
-                        If form1.model(j).ToString.ToUpper = "NON" Then
+                        If form1.model(j).ToUpper = "NON" Then
                             Dim tmp, tmp2 As Single
                             Dim vn As Integer
                             Dim vn1, vn2 As Single
@@ -407,7 +407,7 @@ Partial Public Class Dialog3
                         End If
                         If form1.model(j) = "GRM" Then
                             Dim Pk(10) As Single
-                            For ii1 As Integer = 1 To CInt(form1.cate(j)) - 1
+                            For ii1 As Integer = 1 To form1.cate(j) - 1
                                 If ii1 = 1 Then Pk(0) = 1
                                 ' Math.Pow(Math.Exp(1), x) is e^x, so this is the same logistic
                                 ' boundary as in the GRM probability plot. Pk(0) = 1 is the
@@ -792,7 +792,7 @@ Partial Public Class Dialog3
                         SumI(k, j) = SumA * Pk(k, j)
                     Next
                 Next
-                For k = 1 To CInt(form1.cate(itemNum)) + 1
+                For k = 1 To form1.cate(itemNum) + 1
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
@@ -1035,6 +1035,5 @@ Partial Public Class Dialog3
             End If
 
         End If
-        Exit Sub
     End Sub
 End Class
