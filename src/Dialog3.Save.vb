@@ -44,7 +44,7 @@ Partial Public Class Dialog3
         Dim areasm, areasm1 As Single
         Dim mm As Single
         Dim ss As Integer
-        Dim ss1, a_, b_, probo, proba, pj As Single
+        Dim ss1, probo, proba, pj As Single
         Dim hit As Boolean
         Dim r As String
 
@@ -225,20 +225,19 @@ Partial Public Class Dialog3
 
             If form1.model(itemNum) = "GRM" Then
 
-                Dim pk(10), bk(10), p_k(10) As Single
+                Dim pk(10) As Single
                 'Poly. ITEM CHARAC. (GRM)
                 pcn = -1 : X = -3
-                Dim pk1(form1.cate(itemNum) - 1, 60), pk2(form1.cate(itemNum) - 1, 60) As Single
+                Dim pk1(form1.cate(itemNum) - 1, 60) As Single
                 Do
                     ' This writes 0 into column 0 of form1's shared b array for this item.
                     pcn = pcn + 1 : cc = 0 : form1.b(itemNum, 0) = 0
                     For ss = 0 To form1.cate(itemNum) - 1
 
-                        a_ = form1.a(itemNum, 1) : b_ = form1.b(itemNum, ss)
                         If ss = 0 Then
                             pk(ss) = 1
                         Else
-                            pk(ss) = (1 / (1 + Math.Exp(-form1.D * a_ * (X - b_))))
+                            pk(ss) = (1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (X - form1.b(itemNum, ss)))))
                             ' Category ss-1 is the gap between neighbouring boundary curves. With
                             ' P*1 = 0.8 and P*2 = 0.3, the categories get 0.2, 0.5 and 0.3.
                             pk1(ss - 1, pcn) = pk(ss - 1) - pk(ss)
@@ -264,10 +263,10 @@ Partial Public Class Dialog3
             End If
 
             If form1.model(itemNum) = "RSM" Then
-                Dim pkr(10), sum_pkr(10), sum_pkr1(10) As Single
+                Dim sum_pkr(10), sum_pkr1(10) As Single
                 'Poly. ITEM CHARAC. (RSM)
                 pcn = -1 : X = -3
-                Dim pkr1(form1.cate(itemNum) - 1, 60), pkr2(form1.cate(itemNum) - 1, 60) As Single
+                Dim pkr2(form1.cate(itemNum) - 1, 60) As Single
                 Do
                     ' cc is the normalizing total for one theta point, so it must restart at 0 for
                     ' each point.
@@ -275,12 +274,10 @@ Partial Public Class Dialog3
 
                     For ss = 0 To form1.cate(itemNum) - 1
                         If ss = 0 Then
-                            pkr(ss) = 1
                             sum_pkr(ss) = 0
                         Else
                             ' Each step threshold is the common location b(itemNum, 1) plus the
                             ' category offset c(itemNum, ss).
-                            pkr(ss) = (1 / (1 + Math.Exp(-form1.D * (X - form1.b(itemNum, 1) - form1.c(itemNum, ss)))))
                             sum_pkr(ss) = (form1.D * (X - form1.b(itemNum, 1) - form1.c(itemNum, ss))) + sum_pkr(ss - 1)
                         End If
                         sum_pkr1(ss) = Math.Exp(sum_pkr(ss))
@@ -309,19 +306,17 @@ Partial Public Class Dialog3
 
             If form1.model(itemNum) = "PCM" Then
 
-                Dim pkp(10), sum_pkp(10), sum_pkp1(10) As Single
+                Dim sum_pkp(10), sum_pkp1(10) As Single
                 'Poly. ITEM CHARAC. (PCM)
                 pcn = -1 : X = -3
-                Dim pkp1(form1.cate(itemNum) - 1, 60), pkp2(form1.cate(itemNum) - 1, 60) As Single
+                Dim pkp2(form1.cate(itemNum) - 1, 60) As Single
                 Do
                     pcn = pcn + 1 : cc = 0 : form1.b(itemNum, 0) = 0
 
                     For ss = 0 To form1.cate(itemNum) - 1
                         If ss = 0 Then
-                            pkp(ss) = 1
                             sum_pkp(ss) = 0
                         Else
-                            pkp(ss) = (1 / (1 + Math.Exp(-form1.D * (X - form1.b(itemNum, ss)))))
                             sum_pkp(ss) = (form1.D * (X - form1.b(itemNum, ss))) + sum_pkp(ss - 1)
                         End If
                         sum_pkp1(ss) = Math.Exp(sum_pkp(ss))
@@ -347,19 +342,17 @@ Partial Public Class Dialog3
             End If
 
             If form1.model(itemNum) = "GPCM" Then
-                Dim pkg(10), sum_pkg(10), sum_pkg1(10) As Single
+                Dim sum_pkg(10), sum_pkg1(10) As Single
                 'Poly. ITEM CHARAC. (GPCM)
                 pcn = -1 : X = -3
-                Dim pkg1(form1.cate(itemNum) - 1, 60), pkg2(form1.cate(itemNum) - 1, 60) As Single
+                Dim pkg2(form1.cate(itemNum) - 1, 60) As Single
                 Do
                     pcn = pcn + 1 : cc = 0 : form1.b(itemNum, 0) = 0
 
                     For ss = 0 To form1.cate(itemNum) - 1
                         If ss = 0 Then
-                            pkg(ss) = 1
                             sum_pkg(ss) = 0
                         Else
-                            pkg(ss) = (1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (X - form1.b(itemNum, ss)))))
                             sum_pkg(ss) = (form1.D * form1.a(itemNum, 1) * (X - form1.b(itemNum, ss))) + sum_pkg(ss - 1)
                         End If
                         sum_pkg1(ss) = Math.Exp(sum_pkg(ss))
@@ -474,7 +467,6 @@ Partial Public Class Dialog3
 
                         If form1.model(k) = "GRM" Then
                             Dim pk(10) As Single
-                            Dim pk1(form1.cate(k) - 1, 60) As Single
                             'Poly. ITEM CHARAC. (GRM)
 
                             '---P******(true function)
@@ -500,15 +492,13 @@ Partial Public Class Dialog3
 
                         If form1.model(k).ToUpper = "RSM" Then
 
-                            Dim pk(10), sum_pk(10), sum_pk1(10) As Single
+                            Dim sum_pk(10), sum_pk1(10) As Single
                             pj = 0 : form1.b(k, 0) = 0
 
                             For m2 = 0 To form1.cate(k) - 1
                                 If m2 = 0 Then
-                                    pk(m2) = 1
                                     sum_pk(m2) = 0
                                 Else
-                                    pk(m2) = (1 / (1 + Math.Exp(-form1.D * (X - form1.b(k, 1) - form1.c(k, m2)))))
                                     sum_pk(m2) = (form1.D * (X - form1.b(k, 1) - form1.c(k, m2))) + sum_pk(m2 - 1)
                                 End If
                                 sum_pk1(m2) = Math.Exp(sum_pk(m2))
@@ -528,16 +518,14 @@ Partial Public Class Dialog3
 
                         If form1.model(k) = "PCM" Then
 
-                            Dim pk(10), sum_pk(10), sum_pk1(10) As Single
+                            Dim sum_pk(10), sum_pk1(10) As Single
 
                             pj = 0 : form1.b(k, 0) = 0
 
                             For m2 = 0 To form1.cate(k) - 1
                                 If m2 = 0 Then
-                                    pk(m2) = 1
                                     sum_pk(m2) = 0
                                 Else
-                                    pk(m2) = (1 / (1 + Math.Exp(form1.D * -(X - form1.b(k, m2)))))
                                     sum_pk(m2) = (form1.D * (X - form1.b(k, m2))) + sum_pk(m2 - 1)
                                 End If
                                 sum_pk1(m2) = Math.Exp(sum_pk(m2))
@@ -553,16 +541,14 @@ Partial Public Class Dialog3
                         'GPCM
 
                         If form1.model(k) = "GPCM" Then
-                            Dim pk(10), sum_pk(10), sum_pk1(10) As Single
+                            Dim sum_pk(10), sum_pk1(10) As Single
 
                             pj = 0 : form1.b(k, 0) = 0
 
                             For m2 = 0 To form1.cate(k) - 1
                                 If m2 = 0 Then
-                                    pk(m2) = 1
                                     sum_pk(m2) = 0
                                 Else
-                                    pk(m2) = (1 / (1 + Math.Exp(-form1.D * form1.a(k, 1) * (X - form1.b(k, m2)))))
                                     sum_pk(m2) = (form1.D * form1.a(k, 1) * (X - form1.b(k, m2))) + sum_pk(m2 - 1)
                                 End If
                                 sum_pk1(m2) = Math.Exp(sum_pk(m2))
@@ -667,7 +653,6 @@ Partial Public Class Dialog3
 
             'InformationFunction (3PL)
             If form1.model(itemNum).ToUpper = "3PLM" Then
-                th1 = form1.D
                 ReDim pn2(60)
                 pcn1 = -1 : rh = -3
                 Do
@@ -690,7 +675,7 @@ Partial Public Class Dialog3
 
             'InformationFunction (PCM)
             If form1.model(itemNum) = "PCM" Then
-                Dim pk(10), sum_pk(10), sum_pk1(10) As Single
+                Dim sum_pk(10), sum_pk1(10) As Single
                 Dim pkk0(form1.cate(itemNum) - 1, 60), pkk(11, 60), sum_X(60), sum_X1(60) As Single
 
                 pcn1 = -1 : rh = -3
@@ -699,10 +684,8 @@ Partial Public Class Dialog3
 
                     For m1 = 0 To form1.cate(itemNum) - 1
                         If m1 = 0 Then
-                            pk(m1) = 1
                             sum_pk(m1) = 0
                         Else
-                            pk(m1) = (1 / (1 + Math.Exp(-form1.D * (rh - form1.b(itemNum, m1)))))
                             sum_pk(m1) = (form1.D * (rh - form1.b(itemNum, m1))) + sum_pk(m1 - 1)
                         End If
                         sum_pk1(m1) = Math.Exp(sum_pk(m1))
@@ -749,7 +732,7 @@ tex1:
 
             'InformationFunction (GPCM)
             If form1.model(itemNum) = "GPCM" Then
-                Dim pkg(10), sum_pkg(10), sum_pkg1(10) As Single
+                Dim sum_pkg(10), sum_pkg1(10) As Single
                 pcn1 = -1 : rh = -3
                 Dim pkg0(form1.cate(itemNum) - 1, 60), pkgk(11, 60), sum_Xg(60), sum_X1g(60) As Single
 
@@ -758,10 +741,8 @@ tex1:
 
                     For m1 = 0 To form1.cate(itemNum) - 1
                         If m1 = 0 Then
-                            pkg(m1) = 1
                             sum_pkg(m1) = 0
                         Else
-                            pkg(m1) = (1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (rh - form1.b(itemNum, m1)))))
                             sum_pkg(m1) = (form1.D * form1.a(itemNum, 1) * (rh - form1.b(itemNum, m1))) + sum_pkg(m1 - 1)
                         End If
 
@@ -801,11 +782,11 @@ texg1:
 
             'InformationFunction (RSM)
             If form1.model(itemNum) = "RSM" Then
-                Dim pkr(10), sum_pkr(10), sum_pkr1(10) As Single
+                Dim sum_pkr(10), sum_pkr1(10) As Single
                 Dim pkrk(11, 60) As Single
                 Dim sum_Xr(60), sum_X1r(60), aras As Single
 
-                Dim pkr0(form1.cate(itemNum) - 1, 60), pkr1(form1.cate(itemNum) - 1, 60) As Single
+                Dim pkr0(form1.cate(itemNum) - 1, 60) As Single
 
                 pcn1 = -1 : rh = -3
 
@@ -816,10 +797,8 @@ texg1:
 
                     For pcn3 = 0 To form1.cate(itemNum) - 1
                         If pcn3 = 0 Then
-                            pkr(pcn3) = 1
                             sum_pkr(pcn3) = 0
                         Else
-                            pkr(pcn3) = (1 / (1 + Math.Exp(-form1.D * (rh - form1.b(itemNum, 1) - form1.c(itemNum, pcn3)))))
                             sum_pkr(pcn3) = (form1.D * (rh - form1.b(itemNum, 1) - form1.c(itemNum, pcn3))) + sum_pkr(pcn3 - 1)
                         End If
                         sum_pkr1(pcn3) = Math.Exp(sum_pkr(pcn3))
@@ -927,7 +906,7 @@ texr1:
                 Dim pkgrm(10), sum_pkgrm(10) As Single
                 Dim x_area_max As Single
                 Dim pkgrm3(11, 60) As Single
-                Dim pkgrm1(form1.cate(itemNum) - 1, 60) As Single, pkgrm2(form1.cate(itemNum) - 1, 60) As Single
+                Dim pkgrm1(form1.cate(itemNum) - 1, 60) As Single
 
                 pcn1 = -1 : rh = -3
                 Do
@@ -943,13 +922,12 @@ texr1:
                     pkgrm(form1.cate(itemNum)) = 0
 
                     For pcn = 0 To form1.cate(itemNum) - 1
-                        a_ = form1.a(itemNum, 1) : b_ = form1.b(itemNum, pcn)
 
                         If pcn = 0 Then
                             pkgrm(pcn) = 1
                         Else
 
-                            pkgrm(pcn) = (1 / (1 + Math.Exp(-form1.D * a_ * (rh - b_))))
+                            pkgrm(pcn) = (1 / (1 + Math.Exp(-form1.D * form1.a(itemNum, 1) * (rh - form1.b(itemNum, pcn)))))
                             pkgrm1(pcn - 1, pcn1) = (pkgrm(pcn - 1) - pkgrm(pcn))
 
                         End If
@@ -1039,18 +1017,16 @@ texr1:
 
                         'PCM
                         If form1.model(m) = "PCM" Then
-                            Dim pkk(10), sum_pk(10), sum_pk1(10) As Single
-                            Dim pcm1(form1.cate(m) - 1, 60), pcm(11, 60) As Single
+                            Dim sum_pk(10), sum_pk1(10) As Single
+                            Dim pcm1(form1.cate(m) - 1, 60) As Single
                             Dim sum_X(60), sum_X1(60) As Single
 
                             cc = 0 : form1.b(m, 0) = 0
 
                             For pcn3 = 0 To form1.cate(m) - 1
                                 If pcn3 = 0 Then
-                                    pkk(pcn3) = 1
                                     sum_pk(pcn3) = 0
                                 Else
-                                    pkk(pcn3) = (1 / (1 + Math.Exp(-form1.D * (X - form1.b(m, pcn3)))))
                                     sum_pk(pcn3) = (form1.D * (X - form1.b(m, pcn3))) + sum_pk(pcn3 - 1)
                                 End If
                                 sum_pk1(pcn3) = Math.Exp(sum_pk(pcn3))
@@ -1073,18 +1049,16 @@ texr1:
 
                         If form1.model(m) = "GPCM" Then
 
-                            Dim pkg(10), sum_pkg(10), sum_pkg1(10) As Single
-                            Dim grm1(form1.cate(m) - 1, 60), grm(11, 60) As Single
+                            Dim sum_pkg(10), sum_pkg1(10) As Single
+                            Dim grm1(form1.cate(m) - 1, 60) As Single
                             Dim sum_Xg(60), sum_X1g(60), gpcm_cc As Single
 
                             gpcm_cc = 0 : form1.b(m, 0) = 0
 
                             For pcn3 = 0 To form1.cate(m) - 1
                                 If pcn3 = 0 Then
-                                    pkg(pcn3) = 1
                                     sum_pkg(pcn3) = 0
                                 Else
-                                    pkg(pcn3) = (1 / (1 + Math.Exp(-form1.D * form1.a(m, 1) * (X - form1.b(m, pcn3)))))
                                     sum_pkg(pcn3) = (form1.D * form1.a(m, 1) * (X - form1.b(m, pcn3))) + sum_pkg(pcn3 - 1)
                                 End If
                                 sum_pkg1(pcn3) = Math.Exp(sum_pkg(pcn3))
@@ -1108,8 +1082,6 @@ texr1:
                         If form1.model(m) = "GRM" Then
 
                             Dim pkgrm(10), sum_pkgrm(10) As Single
-                            Dim pkgrm3(11, 60) As Single
-                            Dim pkgrm1(form1.cate(m) - 1), pkgrm2(form1.cate(m) - 1) As Single
                             Dim x_area_max As Single
 
                             form1.b(m, 0) = 0
@@ -1119,14 +1091,11 @@ texr1:
                             x_area_max = 0
 
                             For pcn3 = 0 To form1.cate(m) - 1
-                                a_ = form1.a(m, 1) : b_ = form1.b(m, pcn3)
                                 If pcn3 = 0 Then
                                     pkgrm(pcn3) = 1
                                 Else
-                                    pkgrm(pcn3) = (1 / (1 + Math.Exp(-form1.D * a_ * (X - b_))))
-                                    pkgrm1(pcn3 - 1) = (pkgrm(pcn3 - 1) - pkgrm(pcn3))
+                                    pkgrm(pcn3) = (1 / (1 + Math.Exp(-form1.D * form1.a(m, 1) * (X - form1.b(m, pcn3)))))
                                 End If
-                                If pcn3 = form1.cate(m) - 1 Then pkgrm1(pcn3) = pkgrm(pcn3)
                             Next pcn3
 
                             For pcn3 = 0 To form1.cate(m) - 1
@@ -1142,19 +1111,17 @@ texr1:
 
                         If form1.model(m) = "RSM" Then
 
-                            Dim pkr(10), sum_pkr(10), sum_pkr1(10) As Single
-                            Dim rsm(11, 60), sum_Xr(60), sum_X1r(60) As Single
-                            Dim rsm1(form1.cate(m) - 1, 60), rsm2(form1.cate(m) - 1, 60) As Single
+                            Dim sum_pkr(10), sum_pkr1(10) As Single
+                            Dim sum_Xr(60), sum_X1r(60) As Single
+                            Dim rsm2(form1.cate(m) - 1, 60) As Single
                             Dim rsm_cc As Single
 
                             rsm_cc = 0 : form1.b(m, 0) = 0
 
                             For pcn3 = 0 To form1.cate(m) - 1
                                 If pcn3 = 0 Then
-                                    pkr(pcn3) = 1
                                     sum_pkr(pcn3) = 0
                                 Else
-                                    pkr(pcn3) = (1 / (1 + Math.Exp(-form1.D * (X - form1.b(m, 1) - form1.c(m, pcn3)))))
                                     sum_pkr(pcn3) = (form1.D * (X - form1.b(m, 1) - form1.c(m, pcn3))) + sum_pkr(pcn3 - 1)
                                 End If
                                 sum_pkr1(pcn3) = Math.Exp(sum_pkr(pcn3))
