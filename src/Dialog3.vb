@@ -119,7 +119,8 @@ Partial Public Class Dialog3
                     Dim tmp3 As Single = (Math.Exp(form1.D * (i - form1.b(itemNum, 1))) / (1 + Math.Exp(form1.D * (i - form1.b(itemNum, 1)))))
                     ' x = 40 + 8·j maps −3..3 onto 40..520 at 80 px per unit, and y = 315 − 300·p
                     ' maps probability 0..1 onto 315..15.
-                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * tmp3)
+                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * tmp3)
+                    Points(j) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -131,7 +132,8 @@ Partial Public Class Dialog3
                 For i As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim tmp3 As Single = Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))) / (1 + Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))))
-                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * tmp3)
+                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * tmp3)
+                    Points(j) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -143,7 +145,8 @@ Partial Public Class Dialog3
                 For i As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim tmp3 As Single = (form1.c(itemNum, 1) + (1 - form1.c(itemNum, 1)) * (Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))) / (1 + Math.Exp(form1.D * form1.a(itemNum, 1) * (i - form1.b(itemNum, 1))))))
-                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * tmp3)
+                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * tmp3)
+                    Points(j) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -179,7 +182,8 @@ Partial Public Class Dialog3
                             vn1 = vn1 + (vn2 - vn1) / (tmp / tmp2)
                         End If
                     Next
-                    Points(j) = New PointF(40 + 8 * j, 315 - 300 * vn1)
+                    Dim p1 As New PointF(40 + 8 * j, 315 - 300 * vn1)
+                    Points(j) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
             End If
@@ -191,7 +195,7 @@ Partial Public Class Dialog3
                 Dim Boundary(10) As Single
                 Dim k As Integer
                 j = -1
-                Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
+                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     ' This writes 0 into column 0 of the shared b table for this item on every
@@ -206,18 +210,19 @@ Partial Public Class Dialog3
                             ' P(k − 1) = P*(k − 1) − P*(k) needs the previous boundary, so k must
                             ' run upward. For cate = 3, boundaries 1, 0.8 and 0.3 give category
                             ' probabilities 0.2, 0.5 and 0.3.
-                            Pk_t(k - 1, j) = Boundary(k - 1) - Boundary(k)
+                            Pk_t_1(k - 1, j) = Boundary(k - 1) - Boundary(k)
                         End If
                         ' The top category keeps its whole boundary probability, because there is
                         ' no boundary above it.
-                        If k = form1.cate(itemNum) - 1 Then Pk_t(k, j) = Boundary(k)
+                        If k = form1.cate(itemNum) - 1 Then Pk_t_1(k, j) = Boundary(k)
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -230,7 +235,7 @@ Partial Public Class Dialog3
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
-                Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
+                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -250,14 +255,15 @@ Partial Public Class Dialog3
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
-                        Pk_t(k, j) = Pk(k) / sum
+                        Pk_t_1(k, j) = Pk(k) / sum
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -270,7 +276,7 @@ Partial Public Class Dialog3
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
-                Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
+                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -287,14 +293,15 @@ Partial Public Class Dialog3
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
-                        Pk_t(k, j) = Pk(k) / sum
+                        Pk_t_1(k, j) = Pk(k) / sum
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -307,7 +314,7 @@ Partial Public Class Dialog3
                 Dim Pk(10) As Single
                 Dim k As Integer
                 j = -1
-                Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
+                Dim Pk_t_1(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -322,14 +329,15 @@ Partial Public Class Dialog3
                         sum = sum + Pk(k)
                     Next
                     For k = 0 To form1.cate(itemNum) - 1
-                        Pk_t(k, j) = Pk(k) / sum
+                        Pk_t_1(k, j) = Pk(k) / sum
                     Next
                 Next
                 For ii = 1 To form1.cate(itemNum)
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * Pk_t(ii - 1, j))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * Pk_t_1(ii - 1, j))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(ii), Points)
                 Next
@@ -358,7 +366,8 @@ Partial Public Class Dialog3
                     ii = -1
                     For t As Single = -3 To 3 Step 0.1
                         ii = ii + 1
-                        Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * Pk(k, ii))
+                        Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * Pk(k, ii))
+                        Points(ii) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k), Points)
                 Next
@@ -499,7 +508,8 @@ Partial Public Class Dialog3
 
                 For ii = 0 To 60
                     ' Est / TotalCat scales the expected test score into 0..1 of the plot height.
-                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / TotalCat))
+                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / TotalCat))
+                    Points(ii) = p1
                 Next
                 ' If the curve cannot be drawn, the handler stops here and the right-hand axis and
                 ' its labels are skipped.
@@ -539,7 +549,8 @@ Partial Public Class Dialog3
                     ' Dividing by Yscale + 0.1 keeps the peak just below the top and avoids
                     ' dividing by zero when every value is 0. For Yscale = 0.9 the peak lands at y
                     ' = 315 − 300 × 0.9 = 45.
-                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
+                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
+                    Points(ii) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -556,7 +567,8 @@ Partial Public Class Dialog3
                     If Yscale < Est(j) Then Yscale = Est(j)
                 Next
                 For ii = 0 To 60
-                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
+                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
+                    Points(ii) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -574,7 +586,8 @@ Partial Public Class Dialog3
                     If Yscale < Est(j) Then Yscale = Est(j)
                 Next
                 For ii = 0 To 60
-                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
+                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (Est(ii) / (Yscale + 0.1)))
+                    Points(ii) = p1
                 Next
                 e.Graphics.DrawCurve(Pens.Blue, Points)
 
@@ -589,7 +602,7 @@ Partial Public Class Dialog3
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
                 Dim SumI(11, 60) As Single
                 Dim SumA(60) As Single
-                Dim SquaredMean(60) As Single
+                Dim SumA_Suquare(60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -607,15 +620,15 @@ Partial Public Class Dialog3
                     For k = 1 To form1.cate(itemNum) - 1
                         Pk_t(k, j) = Pk(k) / sum
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                        SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
+                        SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                     Next
                     ' This is D² times the score variance Σ k²P − (Σ k·P)². The k = 0 category
                     ' adds nothing to either sum, so the loop above starts at 1. For cate = 2 with
                     ' P(1) = 0.5 it gives D² × (0.5 − 0.25) = 0.25 D². Row cate of SumI
                     ' holds this total item curve, and rows 0 to cate − 1 get it split by category
                     ' probability below.
-                    SquaredMean(j) = SquaredMean(j) ^ 2
-                    SumI(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
+                    SumA_Suquare(j) = SumA_Suquare(j) ^ 2
+                    SumI(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
                     If SumI(form1.cate(itemNum), j) > Yscale Then Yscale = SumI(form1.cate(itemNum), j)
                 Next
                 For k = 0 To form1.cate(itemNum)
@@ -629,7 +642,8 @@ Partial Public Class Dialog3
                             ' cate pass leaves the total as it is and draws it with pen cate + 1.
                             SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
                 Next
@@ -645,7 +659,7 @@ Partial Public Class Dialog3
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
                 Dim SumI(11, 60) As Single
                 Dim SumA(60) As Single
-                Dim SquaredMean(60) As Single
+                Dim SumA_Suquare(60) As Single
                 For t As Single = -3 To 3 Step 0.1
                     j = j + 1
                     Dim sum As Single = 0
@@ -663,12 +677,12 @@ Partial Public Class Dialog3
                     For k = 1 To form1.cate(itemNum) - 1
                         Pk_t(k, j) = Pk(k) / sum
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                        SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
+                        SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                     Next
-                    SquaredMean(j) = SquaredMean(j) ^ 2
+                    SumA_Suquare(j) = SumA_Suquare(j) ^ 2
                     ' This is the same score variance as in PCM, scaled by D²·a² for the item
                     ' slope.
-                    SumI(form1.cate(itemNum), j) = ((form1.D) ^ 2 * (form1.a(itemNum, 1)) ^ 2) * (SumA(j) - SquaredMean(j))
+                    SumI(form1.cate(itemNum), j) = ((form1.D) ^ 2 * (form1.a(itemNum, 1)) ^ 2) * (SumA(j) - SumA_Suquare(j))
                     If SumI(form1.cate(itemNum), j) > Yscale Then Yscale = SumI(form1.cate(itemNum), j)
                 Next
                 For k = 0 To form1.cate(itemNum)
@@ -679,7 +693,8 @@ Partial Public Class Dialog3
                         Else
                             SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
                 Next
@@ -692,7 +707,7 @@ Partial Public Class Dialog3
                 Dim k As Integer
                 Dim SumI(11, 60) As Single
                 Dim SumA(60) As Single
-                Dim SquaredMean(60) As Single
+                Dim SumA_Suquare(60) As Single
                 j = -1
                 Dim Pk_t(form1.cate(itemNum) - 1, 60) As Single
                 For t As Single = -3 To 3 Step 0.1
@@ -711,10 +726,10 @@ Partial Public Class Dialog3
                     For k = 0 To form1.cate(itemNum) - 1
                         Pk_t(k, j) = Pk(k) / sum
                         SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                        SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
+                        SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                     Next
-                    SquaredMean(j) = SquaredMean(j) ^ 2
-                    SumI(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
+                    SumA_Suquare(j) = SumA_Suquare(j) ^ 2
+                    SumI(form1.cate(itemNum), j) = (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
                     If SumI(form1.cate(itemNum), j) > Yscale Then Yscale = SumI(form1.cate(itemNum), j)
                 Next
                 For k = 0 To form1.cate(itemNum)
@@ -725,7 +740,8 @@ Partial Public Class Dialog3
                         Else
                             SumI(k, j) = SumI(form1.cate(itemNum), j) * Pk_t(k, j)
                         End If
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k + 1), Points)
                 Next
@@ -796,7 +812,8 @@ Partial Public Class Dialog3
                     j = -1
                     For t As Single = -3 To 3 Step 0.1
                         j = j + 1
-                        Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                        Points(j) = p1
                     Next
                     e.Graphics.DrawCurve(PenPRESET(k), Points)
                 Next
@@ -861,9 +878,11 @@ Partial Public Class Dialog3
                         ' NaN from a 0/0 category term goes the same way, because comparisons with
                         ' NaN are false.
                         If 315 - 300 * (SumI(k, j) / (Yscale + 0.1)) < 315 Then
-                            Points(j) = New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                            Dim p1 As New PointF(40 + 8 * j, 315 - 300 * (SumI(k, j) / (Yscale + 0.1)))
+                            Points(j) = p1
                         Else
-                            Points(j) = New PointF(40 + 8 * j, 315)
+                            Dim p1 As New PointF(40 + 8 * j, 315)
+                            Points(j) = p1
                         End If
 
                     Next
@@ -911,7 +930,7 @@ Partial Public Class Dialog3
                             Dim k As Integer
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
                             Dim SumA(60) As Single
-                            Dim SquaredMean(60) As Single
+                            Dim SumA_Suquare(60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
@@ -927,10 +946,10 @@ Partial Public Class Dialog3
                             For k = 1 To form1.cate(i) - 1
                                 Pk_t(k, j) = Pk(k) / sum
                                 SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                                SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
+                                SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                             Next
-                            SquaredMean(j) = SquaredMean(j) ^ 2
-                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
+                            SumA_Suquare(j) = SumA_Suquare(j) ^ 2
+                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
                         End If
                         If form1.model(i) = "GPCM" Then
                             Dim LogitSum(10) As Single
@@ -938,7 +957,7 @@ Partial Public Class Dialog3
                             Dim k As Integer
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
                             Dim SumA(60) As Single
-                            Dim SquaredMean(60) As Single
+                            Dim SumA_Suquare(60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
                             For k = 0 To form1.cate(i) - 1
@@ -954,10 +973,10 @@ Partial Public Class Dialog3
                             For k = 1 To form1.cate(i) - 1
                                 Pk_t(k, j) = Pk(k) / sum
                                 SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                                SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
+                                SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                             Next
-                            SquaredMean(j) = SquaredMean(j) ^ 2
-                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (form1.a(i, 1)) ^ 2 * (SumA(j) - SquaredMean(j))
+                            SumA_Suquare(j) = SumA_Suquare(j) ^ 2
+                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (form1.a(i, 1)) ^ 2 * (SumA(j) - SumA_Suquare(j))
                         End If
                         If form1.model(i) = "GRM" Then
                             Dim m(10) As Single
@@ -988,7 +1007,7 @@ Partial Public Class Dialog3
                             Dim Pk(10) As Single
                             Dim k As Integer
                             Dim SumA(60) As Single
-                            Dim SquaredMean(60) As Single
+                            Dim SumA_Suquare(60) As Single
                             Dim Pk_t(form1.cate(i) - 1, 60) As Single
                             Dim sum As Single = 0
                             form1.b(i, 0) = 0
@@ -1004,10 +1023,10 @@ Partial Public Class Dialog3
                             For k = 0 To form1.cate(i) - 1
                                 Pk_t(k, j) = Pk(k) / sum
                                 SumA(j) = SumA(j) + (k ^ 2) * Pk_t(k, j)
-                                SquaredMean(j) = SquaredMean(j) + k * Pk_t(k, j)
+                                SumA_Suquare(j) = SumA_Suquare(j) + k * Pk_t(k, j)
                             Next
-                            SquaredMean(j) = SquaredMean(j) ^ 2
-                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SquaredMean(j))
+                            SumA_Suquare(j) = SumA_Suquare(j) ^ 2
+                            SumC(j) = SumC(j) + (form1.D) ^ 2 * (SumA(j) - SumA_Suquare(j))
                         End If
                         If form1.model(i) = "NRM" Then
                         End If
@@ -1016,7 +1035,8 @@ Partial Public Class Dialog3
                 Next
 
                 For ii = 0 To 60
-                    Points(ii) = New PointF(40 + 8 * ii, 315 - 300 * (SumC(ii) / (Yscale2 + 0.1)))
+                    Dim p1 As New PointF(40 + 8 * ii, 315 - 300 * (SumC(ii) / (Yscale2 + 0.1)))
+                    Points(ii) = p1
                 Next
                 Try
                     e.Graphics.DrawCurve(PenPRESET(11), Points)
