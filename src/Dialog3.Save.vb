@@ -4,25 +4,25 @@ Partial Public Class Dialog3
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
         Dim dp As Drawing.Graphics
-        Dim k, m, b As Integer
+        Dim k, m, TotalCat As Integer
 
         Dim bmp1 As New System.Drawing.Bitmap(617, 350)
         dp = System.Drawing.Graphics.FromImage(bmp1)
 
         dp.FillRectangle(Brushes.White, 1, 1, 617, 350)
-        b = 0
+        TotalCat = 0
 
-        ' b counts the score points of the whole test: cate - 1 per item, 1 per NON item and none
-        ' per NRM item. Items with 2, 2 and 4 categories give b = 5. It is the top of the TCC
-        ' scale.
+        ' TotalCat counts the score points of the whole test: cate - 1 per item, 1 per NON item and
+        ' none per NRM item. Items with 2, 2 and 4 categories give TotalCat = 5. It is the top of the
+        ' TCC scale.
         For k = 1 To form1.m
             If form1.model(k) = "NRM" Then Continue For
             For m = 2 To If(form1.model(k) = "NON", 2, form1.cate(k))
-                b = b + 1
+                TotalCat = TotalCat + 1
             Next m
         Next k
         ' A test of NRM items alone has no score points; a scale of 1 keeps its TCC at 0.
-        If b = 0 Then b = 1
+        If TotalCat = 0 Then TotalCat = 1
 
         'antialiasing
         dp.SmoothingMode = Drawing2D.SmoothingMode.AntiAlias
@@ -574,9 +574,9 @@ Partial Public Class Dialog3
 
                 For pcn = 0 To 60
 
-                    ' The summed expected score is divided by b so that the maximum test score
-                    ' maps to the top of the plot, like probability 1.
-                    p(pcn) = New PointF(40 + (8 * pcn), 315 - (300 * (y(pcn) / b)))
+                    ' The summed expected score is divided by TotalCat so that the maximum test
+                    ' score maps to the top of the plot, like probability 1.
+                    p(pcn) = New PointF(40 + (8 * pcn), 315 - (300 * (y(pcn) / TotalCat)))
 
                 Next pcn
 
@@ -593,9 +593,9 @@ Partial Public Class Dialog3
 
                 For pcn = 0 To 10
                     dp.DrawLine(PenPRESET(11), 520, ((pcn + 1) * 30) - 15, 525, ((pcn + 1) * 30) - 15)
-                    ' The right axis runs from b down to 0 in steps of b/10. With b = 20 it reads
-                    ' 20.0, 18.0, ... 0.0.
-                    r = Format(b - (pcn * (b / 10)), "0.0")
+                    ' The right axis runs from TotalCat down to 0 in steps of TotalCat/10. With
+                    ' TotalCat = 20 it reads 20.0, 18.0, ... 0.0.
+                    r = Format(TotalCat - (pcn * (TotalCat / 10)), "0.0")
                     dp.DrawString(r, font, Brushes.Gray, 530, ((pcn + 1) * 30) - 21)
                 Next pcn
 
